@@ -371,7 +371,7 @@ Public Class Form1
                             Dim tiftagsnotes As TiffData
                             ret = tiffinfopagebyindex(currentfilename, tiftagsnotes, pages_array(j))
 
-                            ret = tiffgetxyresolutionpagebyindex(currentfilename, dpi_x, dpi_y, 2, j)
+                            ret = tiffgetxyresolutionpagebyindex(currentfilename, dpi_x, dpi_y, 2, pages_array(j))
 
                             Dim tiffwidth As Integer = tiftagsnotes.width
                             Dim tifheight As Integer = tiftagsnotes.length
@@ -464,6 +464,18 @@ Public Class Form1
                         i = i + 1
                         ToolStripStatusLabel1.Text = "Page " & j + 1 & " " & currentfilename
                         Application.DoEvents()
+
+                        If stopvar Then
+                            If t_image IsNot Nothing Then
+                                t_image.Dispose()
+                            End If
+                            ToolStripStatusLabel1.Text = "Aborted****"
+                            Me.Cursor = Cursors.Default
+                            ButtonAbort.Enabled = False
+                            Toolstripprogressbar1.Value = 0
+                            Toolstripprogressbar1.Visible = False
+                            Exit Sub
+                        End If
 
 
                     Next j
@@ -1190,7 +1202,7 @@ Public Class Form1
         Dim bitdepth As Integer
         Dim bmData As System.Drawing.Imaging.BitmapData
         Dim lp1 As IntPtr
-        Dim lp2 As Integer
+        Dim lp2 As Long
         Dim rectsize As Rectangle
         Dim returnstatus As Integer
 
@@ -1202,7 +1214,7 @@ Public Class Form1
 
         'Try the byte-by-byte approach as sporadically BitBlt would not show everything, though .NET sees it perfectly
         'fine
-        Dim dst_buff, src_buff As Integer
+        Dim dst_buff, src_buff As Long
 
         Try
 
@@ -1211,7 +1223,7 @@ Public Class Form1
 
                 bmData = bmp.LockBits(rectsize, Imaging.ImageLockMode.ReadOnly, Imaging.PixelFormat.Format1bppIndexed)
                 lp1 = bmData.Scan0
-                lp2 = lp1.ToInt32
+                lp2 = lp1.ToInt64
 
                 freeimage(vimage)
 
@@ -1236,7 +1248,7 @@ Public Class Form1
 
                 bmData = bmp.LockBits(rectsize, Imaging.ImageLockMode.ReadOnly, Imaging.PixelFormat.Format8bppIndexed)
                 lp1 = bmData.Scan0
-                lp2 = lp1.ToInt32
+                lp2 = lp1.ToInt64
 
                 freeimage(vimage)
 
@@ -1260,7 +1272,7 @@ Public Class Form1
 
                 bmData = bmp.LockBits(rectsize, Imaging.ImageLockMode.ReadOnly, Imaging.PixelFormat.Format24bppRgb)
                 lp1 = bmData.Scan0
-                lp2 = lp1.ToInt32
+                lp2 = lp1.ToInt64
 
                 freeimage(vimage)
 
