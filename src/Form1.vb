@@ -514,7 +514,7 @@ Public Class Form1
 
             End If
 
-            frmView.Close()
+            frmView.Hide()
 
 
             Toolstripprogressbar1.Visible = False
@@ -548,7 +548,7 @@ Public Class Form1
 
             End If
 
-            frmView.Close()
+            frmView.Hide()
 
             Toolstripprogressbar1.Visible = False
             Me.Cursor = Cursors.Default

@@ -5,7 +5,7 @@ Public Class AppendTests
 
     Private ReadOnly dir As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())).FullName
 
-    ' A bilevel TIFF: page i is sizes(i) pixels square-ish, a black mark at its top left.
+    ' A TIFF with a page for each width (height three quarters of it), a dark mark at each page's top left.
     Private Function MakeTiff(ByVal name As String, ByVal comp As Compression, ByVal bits As Integer, ByVal dpi As Integer, ParamArray widths() As Integer) As String
         Dim path As String = IO.Path.Combine(dir, name)
         Using tif As Tiff = Tiff.Open(path, "w")
@@ -111,6 +111,23 @@ Public Class AppendTests
         f.CheckboxJPEG.Checked = True
         Dim pages = ReadPages(Append(f))
         Assert.Equal({5, 5, 7}, pages.Select(Function(p) p.comp))
+    End Sub
+
+    <Fact>
+    Public Sub ViewFileAfterAnAppendShowsTheFileItsPagesAndZooms()
+        Dim f = ListJobsTests.NewMain(MakeTiff("g4.tif", Compression.CCITTFAX4, 1, 100, 64, 40),
+                                      MakePicture("c.png", Imaging.ImageFormat.Png))
+        Append(f)
+        f.CheckedListBox1.SelectedIndex = 0
+        ListJobsTests.Handler(f, "ButtonView_Click")
+        Assert.False(frmView.IsDisposed)
+        Assert.Equal(2, frmView.ListBox1.Items.Count)
+        frmView.ListBox1.SelectedIndex = 1
+        ListJobsTests.Handler(frmView, "ListBox1_click")
+        Assert.Equal(20, frmView.PictureBox1.Width) ' 40 px at 100 dpi, half size
+        ListJobsTests.Handler(frmView, "ButtonZoom_Click")
+        Assert.Equal(30, frmView.PictureBox1.Width)
+        frmView.Dispose()
     End Sub
 
     ' The page dialog that appendfiles opens for a checked file is answered from a timer:
