@@ -156,7 +156,6 @@ Module victor
             Marshal.Copy(rgbrow, 0, New IntPtr(bmData.Scan0.ToInt64() + CLng(h - 1 - y) * bmData.Stride), rgbrow.Length)
         Next
         bmp.UnlockBits(bmData)
-        If image.hBitmap <> 0 Then GdipDisposeImage(New IntPtr(image.hBitmap))
         image.hBitmap = bmp.GetHbitmap().ToInt64()
         bmp.Dispose()
         Return 0
