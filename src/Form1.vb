@@ -780,7 +780,7 @@ Public Class Form1
 
                 frmView.Label1.Text = "Pages:"
 
-                CheckedListBox1.Visible = True
+                frmView.ListBox1.Visible = True
 
 
                 frmView.Show()
@@ -848,7 +848,7 @@ Public Class Form1
                 frmView.Show()
 
                 frmView.Label1.Text = "Pages:"
-                CheckedListBox1.Visible = True
+                frmView.ListBox1.Visible = True
 
                 frmView.Show()
 

@@ -130,6 +130,20 @@ Public Class AppendTests
         frmView.Dispose()
     End Sub
 
+    <Fact>
+    Public Sub ViewFileAfterAPageViewShowsThePageListAgain()
+        Dim f = ListJobsTests.NewMain(MakeTiff("three.tif", Compression.CCITTFAX4, 1, 100, 16, 24, 32))
+        f.CheckedListBox1.SelectedIndex = 0
+        frmPages.ListBox2.Items.AddRange(New Object() {1, 2, 3})
+        frmPages.ListBox2.SelectedIndex = 1
+        ListJobsTests.Handler(frmPages, "Button1_Click")
+        Assert.Equal("Page 2", frmView.Label1.Text)
+        ListJobsTests.Handler(f, "ButtonView_Click")
+        Assert.True(frmView.ListBox1.Visible)
+        Assert.Equal({1, 2, 3}, frmView.ListBox1.Items.Cast(Of Integer)())
+        frmView.Dispose()
+    End Sub
+
     ' The page dialog that appendfiles opens for a checked file is answered from a timer:
     ' page 3 moved up twice, all selected, OK.
     <Fact>
