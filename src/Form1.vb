@@ -295,6 +295,8 @@ Public Class Form1
                     Next
 
                     frmPages.Label1.Text = currentfilename
+                    'Closing the dialog other than by its OK button aborts the append
+                    frmPages.Tag = "Cancel"
                     frmPages.ShowDialog()
 
 
@@ -336,6 +338,9 @@ Public Class Form1
 
                         If canabort = False Then
 
+                            If t_image IsNot Nothing Then
+                                t_image.Dispose()
+                            End If
                             t_image = Bitmap.FromFile(currentfilename)
 
                             Dim ssf As System.Drawing.Imaging.ImageFormat = t_image.RawFormat
@@ -348,6 +353,7 @@ Public Class Form1
 
                             If vbitcount = -1 Then
 
+                                t_image.Dispose()
                                 Toolstripprogressbar1.Visible = False
                                 Me.Cursor = Cursors.Default
                                 MessageBox.Show("*Error encountered in file " & currentfilename, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -453,6 +459,9 @@ Public Class Form1
                         End If
 
                         If ret <> 0 Then
+                            If t_image IsNot Nothing Then
+                                t_image.Dispose()
+                            End If
                             Toolstripprogressbar1.Visible = False
                             Me.Cursor = Cursors.Default
                             MessageBox.Show("**Error encountered in file " & currentfilename & _
@@ -757,6 +766,9 @@ Public Class Form1
             Else
 
 
+                If img_view IsNot Nothing Then
+                    img_view.Dispose()
+                End If
                 img_view = Bitmap.FromFile(CheckedListBox1.SelectedItems(0))
 
                 oFDimension = New System.Drawing.Imaging.FrameDimension(img_view.FrameDimensionsList(0))
@@ -836,6 +848,7 @@ Public Class Form1
 
 
                 frmView.PictureBox1.Image = img_bmp.GetThumbnailImage(frmView.PictureBox1.Width, frmView.PictureBox1.Height, Nothing, myIntPtr)
+                img_bmp.Dispose()
 
                 If frmMain.CheckedListBox1.SelectedItems(0).Length > 80 Then
                     frmView.Text = IO.Path.GetFileName(frmMain.CheckedListBox1.SelectedItems(0))
@@ -1238,7 +1251,7 @@ Public Class Form1
                     Dim y3 As Integer = j * src_buff 'bit map is from bottom to top so these three lines insure flipping image
                     Dim y2 As Integer = (height - j - 1) * vimage.buffwidth
 
-                    CopyData(dst_buff + y2, lp2 + y3, width / 8)
+                    CopyData(dst_buff + y2, lp2 + y3, (width + 7) \ 8)
 
                 Next
                 bitdepth = 1
@@ -1545,7 +1558,7 @@ Public Class Form1
             g.DrawLine(mypen, x, y + 15, x - 5, y + 10)
             g.DrawLine(mypen, x, y + 15, x + 5, y + 10)
 
-            g.Dispose()
+            mypen.Dispose()
         End If
     End Sub
 

@@ -52,6 +52,7 @@ Public Class FormDisplay
                 PictureBox1.Width = CInt((Bitmap1.Width / Bitmap1.HorizontalResolution * 100) / 2)
                 PictureBox1.Height = CInt((Bitmap1.Height / Bitmap1.VerticalResolution * 100) / 2)
                 PictureBox1.Image = Bitmap1.GetThumbnailImage(PictureBox1.Width, PictureBox1.Height, Nothing, IntPtr.Zero)
+                Bitmap1.Dispose()
                 ' The buffer is released only after the thumbnail has been built from it.
                 If Not vimage.buffwidth = 0 Then
                     freeimage(vimage)

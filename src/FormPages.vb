@@ -224,7 +224,7 @@ Partial Public Class FormPages
 
     Private Sub ListBox2_Click1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListBox2.Click
 
-        If ListBox2.Items.Count > 1 Then
+        If ListBox2.Items.Count > 1 And ListBox2.SelectedItems.Count = 1 Then
             Button3.Enabled = True
             Button4.Enabled = True
             Button1.Enabled = True
@@ -234,7 +234,7 @@ Partial Public Class FormPages
             Button1.Enabled = False
         End If
 
-        ButtonView.Enabled = True
+        ButtonView.Enabled = ListBox2.SelectedItems.Count = 1
 
     End Sub
 
@@ -278,6 +278,9 @@ Partial Public Class FormPages
                 Return
             End If
 
+            If img_view IsNot Nothing Then
+                img_view.Dispose()
+            End If
             img_view = System.Drawing.Image.FromFile(frmMain.CheckedListBox1.SelectedItems(0))
 
             oFDimension = New FrameDimension(img_view.FrameDimensionsList(0))
@@ -350,6 +353,7 @@ Partial Public Class FormPages
                 frmView.PictureBox1.Height = CInt(bm.Height / bm.VerticalResolution * 100 / 2)
 
                 frmView.PictureBox1.Image = bm.GetThumbnailImage(frmView.PictureBox1.Width, frmView.PictureBox1.Height, Nothing, Nothing)
+                bm.Dispose()
 
                 If frmMain.CheckedListBox1.SelectedItems.Item(0).Length > 80 Then
                     frmView.Text = System.IO.Path.GetFileName(frmMain.CheckedListBox1.SelectedItems.Item(0))

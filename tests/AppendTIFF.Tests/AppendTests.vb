@@ -176,6 +176,32 @@ Public Class AppendTests
     End Sub
 
     <Fact>
+    Public Sub ClosingThePageDialogAbortsTheAppend()
+        Dim f = ListJobsTests.NewMain(MakeTiff("three.tif", Compression.CCITTFAX4, 1, 100, 16, 24, 32))
+        pages_array = New Integer() {1} ' a pick left from an earlier file
+        Dim t As New Timer With {.Interval = 1}
+        AddHandler t.Tick, Sub()
+                               t.Stop()
+                               frmPages.Close() ' as its close box does
+                           End Sub
+        t.Start()
+        Dim output As String = Append(f)
+        Assert.Equal("Aborted****", f.ToolStripStatusLabel1.Text)
+        Assert.False(IO.File.Exists(output))
+    End Sub
+
+    ' A ctrl-click that takes off the only selected page leaves nothing to move or view.
+    <Fact>
+    Public Sub PageClickWithNoPageSelectedLeavesMoveAndViewOff()
+        ListJobsTests.NewMain()
+        frmPages.ListBox2.Items.AddRange(New Object() {1, 2, 3})
+        frmPages.ListBox2.SelectedIndex = 1
+        frmPages.ListBox2.ClearSelected()
+        ListJobsTests.Handler(frmPages, "ListBox2_Click1")
+        Assert.False(frmPages.Button1.Enabled Or frmPages.Button3.Enabled Or frmPages.Button4.Enabled Or frmPages.ButtonView.Enabled)
+    End Sub
+
+    <Fact>
     Public Sub AbortStopsTheAppendAfterThePageInHand()
         Dim f = ListJobsTests.NewMain(MakeTiff("many.tif", Compression.LZW, 24, 0, 16, 16, 16, 16, 16, 16),
                                       MakePicture("c.png", Imaging.ImageFormat.Png))
