@@ -1567,7 +1567,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub Label3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LabelWhyCheckboxes.Click
+    Private Sub LabelWhyCheckboxes_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LabelWhyCheckboxes.Click
 
         Dim msg As String
 

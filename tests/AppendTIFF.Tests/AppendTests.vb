@@ -136,7 +136,7 @@ Public Class AppendTests
         f.CheckedListBox1.SelectedIndex = 0
         frmPages.ListBox2.Items.AddRange(New Object() {1, 2, 3})
         frmPages.ListBox2.SelectedIndex = 1
-        ListJobsTests.Handler(frmPages, "Button1_Click")
+        ListJobsTests.Handler(frmPages, "ButtonView_Click")
         Assert.Equal("Page 2", frmView.Label1.Text)
         ListJobsTests.Handler(f, "ButtonView_Click")
         Assert.True(frmView.ListBox1.Visible)
