@@ -318,9 +318,9 @@ Partial Public Class FormPages
                 Dim bm As Bitmap
 
                 Dim iErrCode As Int32
-                Dim x As Int32
-                Dim y As Int32
-                Dim d As Int32
+                Dim dpi_x As Int32
+                Dim dpi_y As Int32
+                Dim resunit As Int32
 
                 Dim width As Int32
                 Dim length As Int32
@@ -340,14 +340,12 @@ Partial Public Class FormPages
                 vbitcount = tiffinfo.vbitcount
 
 
-                tiffgetxyresolutionpagebyindex(frmMain.CheckedListBox1.SelectedItems(0), y, x, d, ListBox2.SelectedItem - 1)
+                tiffgetxyresolutionpagebyindex(frmMain.CheckedListBox1.SelectedItems(0), dpi_x, dpi_y, resunit, ListBox2.SelectedItem - 1)
 
                 iErrCode = allocimage(vimage, width, length, vbitcount)
                 iErrCode = loadtifpagebyindex(frmMain.CheckedListBox1.SelectedItems(0), vimage, ListBox2.SelectedItem - 1)
                 bm = Image.FromHbitmap(New IntPtr(vimage.hBitmap))
-                ' The value received into y is used as the horizontal resolution and x as the
-                ' vertical, so keep this call in step with the call that fills them.
-                bm.SetResolution(y, x)
+                bm.SetResolution(dpi_x, dpi_y)
 
                 frmView.PictureBox1.Width = CInt(bm.Width / bm.HorizontalResolution * 100 / 2)
                 frmView.PictureBox1.Height = CInt(bm.Height / bm.VerticalResolution * 100 / 2)
