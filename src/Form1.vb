@@ -229,7 +229,7 @@ Public Class Form1
 
     Public Sub appendfiles()
 
-        Dim canabort As Boolean = False
+        Dim istiff As Boolean = False
         Dim ret, dpi_x, dpi_y As Integer
         Dim i As Integer
         Dim comp As Integer
@@ -264,12 +264,12 @@ Public Class Form1
 
                 'Get the number of pages in the currentfilename
                 If ext = ".bmp" Or ext = ".gif" Or ext = ".jpg" Or ext = ".png" Then
-                    canabort = False
+                    istiff = False
                     nrpages = 1
 
                 Else
                     ret = tiffgetpageinfo(currentfilename, nrpages, comp, 1)
-                    canabort = True
+                    istiff = True
 
                 End If
 
@@ -336,7 +336,7 @@ Public Class Form1
 
                         comp = -1
 
-                        If canabort = False Then
+                        If istiff = False Then
 
                             If t_image IsNot Nothing Then
                                 t_image.Dispose()
@@ -393,7 +393,7 @@ Public Class Form1
 
 
                         If RadioButtonAuto.Checked Then 'Original Compression
-                            If canabort And comp <> -1 Then
+                            If istiff And comp <> -1 Then
                                 Select Case comp
                                     Case 4 'CCITT4
                                         comp = 84
