@@ -90,17 +90,13 @@ Public Class Form1
     End Sub
 
     Private Sub LabelOutputFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim ret As Boolean
-
-        ret = selectoutputfilename()
+        selectoutputfilename()
 
     End Sub
 
     Private Sub ButtonOutputFileName_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        Dim ret As Boolean
-
-        ret = selectoutputfilename()
+        selectoutputfilename()
 
     End Sub
 
@@ -206,7 +202,7 @@ Public Class Form1
 
         savefilename_temp = savefilename
         For i = 0 To CheckedListBox1.Items.Count - 1
-            If CheckedListBox1.Items(i).ToString().ToLower = savefilename.ToString().ToLower Then
+            If CheckedListBox1.Items(i).ToString().ToLower = savefilename.ToLower Then
                 '-> Create temporary file in the temp dir
                 tempfile = IO.Path.GetTempFileName()
                 savefilename_temp = tempfile
@@ -343,8 +339,7 @@ Public Class Form1
                             End If
                             t_image = Bitmap.FromFile(currentfilename)
 
-                            Dim ssf As System.Drawing.Imaging.ImageFormat = t_image.RawFormat
-                            If ssf.Equals(System.Drawing.Imaging.ImageFormat.Jpeg) Then
+                            If t_image.RawFormat.Equals(System.Drawing.Imaging.ImageFormat.Jpeg) Then
                                 jpeg_yesno = True
                             End If
 
@@ -501,8 +496,7 @@ Public Class Form1
 
             For ichk = 0 To CheckedListBox1.Items.Count - 1
 
-                Dim checked1 As Boolean = CheckedListBox1.GetSelected(ichk)
-                If checked1 Then
+                If CheckedListBox1.GetSelected(ichk) Then
                     CheckedListBox1.SetSelected(ichk, False)
                     Exit For
                 End If
@@ -644,11 +638,9 @@ Public Class Form1
         End If
 
 
-        Dim msg1 As String = "Highlight the file to use as your default output file."
-        Label1.Text = msg1
+        Label1.Text = "Highlight the file to use as your default output file."
 
-        Dim msg2 As String = "Move files up or down to change their order."
-        Label2.Text = msg2
+        Label2.Text = "Move files up or down to change their order."
 
 
         If key <> "" Then
@@ -1549,8 +1541,8 @@ Public Class Form1
             Dim g As System.Drawing.Graphics = e.Graphics
             g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
 
-            Dim x As Object = 16
-            Dim y As Object = 70
+            Dim x As Integer = 16
+            Dim y As Integer = 70
             Dim mypen As New Pen(Color.Blue, 1)
 
             g.DrawLine(mypen, x, y, x + 158, y)
